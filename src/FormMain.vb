@@ -85,8 +85,6 @@ Public Class FormMain
                     ErrorFlag = False
                     sAnswer = Evaluation(s1)
                     If ErrorFlag = False Then
-                        Answer = CDbl(sAnswer)
-
                         'Errorラベル消去
                         LabelError.BackColor = Color.White
                         LabelError.ForeColor = Color.Black
@@ -100,6 +98,7 @@ Public Class FormMain
                             Suspend = False
                             Exit Sub
                         End If
+                        Answer = CDbl(sAnswer)
 
                         If sAnswer <> "" Then
                             ' Results longer than 16 characters are passed to CmmonModule.Trim
@@ -1253,6 +1252,8 @@ Public Class FormMain
             v1 = v2.ToString()
             Return v1
         Else
+            ErrorFlag = True
+            ErrorMsg = s0 & "?"
             Return ""
         End If
     End Function

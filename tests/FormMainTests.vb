@@ -126,6 +126,25 @@ Public Class FormMainTests
     End Sub
 
     <Fact>
+    Public Sub ClearDuringAnEvaluationStopsItAndKeepsTheAnswer()
+        Assert.Equal("3", Evaluate("1+2"))
+        Form.EntryTextBox.Text = "2*3"
+        Form.BeginInvoke(New MethodInvoker(AddressOf Form.ButtonClear.PerformClick))
+        Form.ButtonEqual.PerformClick()
+        Assert.Equal("3", Form.AnswerTextBox.Text)
+        AssertMarker("?", Color.White)
+    End Sub
+
+    <Fact>
+    Public Sub EmptyBracketsAreAnErrorThatClearEnds()
+        Evaluate("()")
+        AssertMarker("E", Color.Red)
+        Form.ButtonClear.PerformClick()
+        Assert.Equal("", Form.EntryTextBox.Text)
+        Assert.Equal("", Form.AnswerTextBox.Text)
+    End Sub
+
+    <Fact>
     Public Sub OperatorsBindAndSignsFold()
         Assert.Equal("8", Evaluate("8/2*2"))
         Assert.Equal("1", Evaluate("7\2*2"))
