@@ -92,7 +92,7 @@ Module CmmonModule
             Case "5" To "9"
                 s_right = Microsoft.VisualBasic.Right(s_left, 2)
                 v = CInt(s_right) + 1
-                s_right = v.ToString()
+                s_right = v.ToString("00")
                 str = str.Substring(0, cn - 2) + s_right
             Case Else
                 str = s_left

@@ -4,6 +4,7 @@ Public Class CmmonModuleTests
         Assert.Equal("12", CmmonModule.Trim("12", 16))
         Assert.Equal("0.33333333333333", CmmonModule.Trim("0.333333333333333", 16))
         Assert.Equal("0.66666666666667", CmmonModule.Trim("0.666666666666667", 16))
+        Assert.Equal("-0.4576575543603", CmmonModule.Trim("-0.457657554360286", 16))
         Assert.Equal("3.3333333333E+19", CmmonModule.Trim("3.33333333333333E+19", 16))
     End Sub
 
