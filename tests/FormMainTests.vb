@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Drives a shown FormMain through its own buttons, as a user would.
 ''' </summary>
