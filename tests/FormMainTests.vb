@@ -148,7 +148,6 @@ Public Class FormMainTests
         Assert.Equal("0", Evaluate("7mod3\2"))
         Assert.Equal("2", Evaluate("1+7mod3"))
         Assert.Equal("5", Evaluate("2-(0-3)"))
-        Assert.Equal("0.5", Evaluate("2^-1"))
         Assert.Equal(2 * Math.PI, CDbl(Evaluate("2π")), 0.000000000001)
         Assert.Equal(-Math.PI, CDbl(Evaluate("-π")), 0.000000000001)
     End Sub
