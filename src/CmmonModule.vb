@@ -67,7 +67,7 @@ Module CmmonModule
         len = str.Length
 
         ex = str.IndexOf("E")
-        If ex >= 0 Then
+        If ex >= 0 And len > cn Then
             s_left = str.Substring(ex)
             constE = str.Substring(0, cn - s_left.Length + 1)
             str = RoundTrim(constE, cn - s_left.Length) + s_left
@@ -90,10 +90,9 @@ Module CmmonModule
 
         Select Case s_right
             Case "5" To "9"
-                s_right = Microsoft.VisualBasic.Right(s_left, 2)
-                v = CInt(s_right) + 1
-                s_right = v.ToString("00")
-                str = str.Substring(0, cn - 2) + s_right
+                ' Decimal rounding carries through 9s and the decimal point: 0.0999…9 gives 0.1000…0.
+                v = InStr(s_left, ".")
+                str = Decimal.Round(CDec(str.Substring(0, cn + 1)), If(v > 0, cn - v, 0), MidpointRounding.AwayFromZero).ToString()
             Case Else
                 str = s_left
         End Select

@@ -384,7 +384,18 @@ Public Class FormMain
 
         s1 = DelParenthesis(s0)
         Dim separator As Char() = {","c}
+        ' Only commas outside brackets split, so "atan2(1,1),2" gives two parts. The others are
+        ' marked with vbNullChar while splitting and put back after.
+        Dim LR As Integer = 0
+        For i As Integer = 0 To s1.Length - 1
+            If s1.Chars(i) = "(" Then LR = LR + 1
+            If s1.Chars(i) = ")" Then LR = LR - 1
+            If s1.Chars(i) = "," And LR > 0 Then Mid(s1, i + 1, 1) = vbNullChar
+        Next
         Dim s As String() = s1.Split(separator)
+        For i As Integer = 0 To s.Length - 1
+            s(i) = s(i).Replace(vbNullChar, ",")
+        Next
         If s.Length = 0 Then
             ErrorMsg = "Num?"
             ErrorFlag = True
@@ -434,10 +445,10 @@ Public Class FormMain
                     Exit Do
                 Else
                     s2 = DelSpace(fc.ExtEq)
-                    ' X takes the argument text itself, not its value. "cot(1+1)" becomes the
-                    ' expansion of cot with 1+1 written in for X, and the Do loop then parses that
-                    ' text.
-                    s1 = s2.Replace("X", fc.Args)
+                    ' X takes the argument text itself in brackets, not its value. In "cot(1+1)*2"
+                    ' the call becomes the bracketed expansion of cot with (1+1) written in for X,
+                    ' and the Do loop then parses that text.
+                    s1 = s1.Replace(fc.Name & "(" & fc.Args & ")", "(" & s2.Replace("X", "(" & fc.Args & ")") & ")")
                     '--->"--"という部分の符号処理
                     s1 = s1.Replace("--", "+")
                     s(i) = s1.Replace("+-", "-")
@@ -552,13 +563,13 @@ Public Class FormMain
                                 Name = Name & s
                             Case "("
                                 ' The name must start the text, or the character before it must be
-                                ' "(", "-" or an operator. "2sin(0)" is rejected with ErrorMsg
-                                ' "2sin".
+                                ' "(", "-", "\", the d of mod or another operator. "2sin(0)" is
+                                ' rejected with ErrorMsg "2sin".
                                 If k >= 0 Then
                                     s = Str.Substring(k, 1)
-                                    ' CheckOperater strips a leading minus, so a lone "-" returns
-                                    ' "" and needs its own test.
-                                    If s = "(" Or s = "-" Or CheckOperater(s) <> "" Then
+                                    ' CheckOperater strips a leading minus and knows neither "\" nor
+                                    ' a lone "d", so these need their own tests.
+                                    If s = "(" Or s = "-" Or s = "\" Or s = "d" Or CheckOperater(s) <> "" Then
                                         Name = Name & "," & (i - 1).ToString
                                         'Loop脱出のための読み
                                         Return Name
@@ -579,7 +590,7 @@ Public Class FormMain
                     Loop
                 ' mod is skipped as an operator, and i moves past "od".
                 Case "m"
-                    Name = Str.Substring(i - 1, 3)
+                    Name = Mid(Str, i, 3)
                     If Name = "mod" Then
                         i = i + 2
                         Name = ""
@@ -926,7 +937,7 @@ Public Class FormMain
                         Return ""
                     End If
                 Case "m" 'mod
-                    c = c & s0.Substring(i, 2)
+                    c = c & Mid(s0, i + 1, 2)
                     If c = "mod" Then
                         If v1 <> "" Then
                             q.Enqueue(CDbl(v1))
@@ -1105,7 +1116,7 @@ Public Class FormMain
                 ' 10^-3 = 0.002, and "1.5e2" gives 150.
                 Case "e", "E"
                     If v1 <> "" Then
-                        c = s0.Substring(i, 1)
+                        c = Mid(s0, i + 1, 1)
                         i = i + 1
                         v = c
                         While i < lenth
@@ -1118,9 +1129,9 @@ Public Class FormMain
                                     i = i - 1
                                     Exit While
                                 Case Else
-                                    c = s0.Substring(i - 1, 3)
+                                    c = Mid(s0, i, 3)
                                     If c <> "mod" Then
-                                        c = c.Substring(0, 2)
+                                        c = Microsoft.VisualBasic.Left(c, 2)
                                         ErrorFlag = True
                                         ErrorMsg = v1 & "E" & v & c & "?"
                                         Return ""
@@ -1505,12 +1516,12 @@ Public Class FormMain
         '
         TransFunc(2).Name = "arccosec"
         TransFunc(2).ArgsNo = 1
-        TransFunc(2).ExtEq = "atan(X / sqrt(X * X - 1)) + (sgn(X) - 1) * (2 * atan(1)) "
+        TransFunc(2).ExtEq = "atan(sgn(X) / sqrt(X * X - 1))"
         TransFunc(2).Help = "アークコセカント arccosec(実数)"
         '
         TransFunc(3).Name = "arccotan"
         TransFunc(3).ArgsNo = 1
-        TransFunc(3).ExtEq = "atan(X) + 2 * atan(1)"
+        TransFunc(3).ExtEq = "2 * atan(1) - atan(X)"
         TransFunc(3).Help = "アークコタンジェント arccotan(実数)"
         '
         TransFunc(4).Name = "harcsec"
@@ -1550,7 +1561,7 @@ Public Class FormMain
         '
         TransFunc(11).Name = "arcsec"
         TransFunc(11).ArgsNo = 1
-        TransFunc(11).ExtEq = "atan(X / sqrt(X * X - 1)) + sgn(X - 1) * (2 * atan(1))"
+        TransFunc(11).ExtEq = "2 * atan(1) - atan(sgn(X) / sqrt(X * X - 1))"
         TransFunc(11).Help = "アークセカント arcsec(実数)"
         '
         TransFunc(12).Name = "arcsin"
@@ -1966,6 +1977,10 @@ Public Class FormMain
         End If
 
         If ErrorFlag = False Then
+            If EqualFlag = True Then
+                EntryTextBox.Text = ""
+                EqualFlag = False
+            End If
             EntryTextBox.Text &= "+"
         End If
     End Sub

@@ -81,6 +81,9 @@ Public Class FormMainTests
         Assert.Equal("2.35", Evaluate("round(2.345,2)"))
         Assert.Equal(Math.PI / 4, CDbl(Evaluate("atan2(1,1)")), 0.000000000001)
         Assert.Equal("1", Evaluate("sec(0)"))
+        Assert.Equal(Math.PI / 4, CDbl(Evaluate("arccotan(1)")), 0.000000000001)
+        Assert.Equal(Math.PI / 3, CDbl(Evaluate("arcsec(2)")), 0.000000000001)
+        Assert.Equal(Math.PI / 6, CDbl(Evaluate("arccosec(2)")), 0.000000000001)
         Assert.Equal(1 / Math.Tan(1), CDbl(Evaluate("cot(1)")), 0.000000000001)
         Assert.Equal(Math.PI, CDbl(Evaluate("π")), 0.000000000001)
         Assert.Equal(Math.E, CDbl(Evaluate("ｅ")), 0.000000000001)
@@ -158,6 +161,8 @@ Public Class FormMainTests
         Assert.Equal("1e+?", Evaluate("1e+"))
         Assert.Equal("e2?", Evaluate("e2"))
         Assert.Equal("2E3ab?", Evaluate("2e3ab5"))
+        Assert.Equal("1e?", Evaluate("1e"))
+        Assert.Equal("1E2x?", Evaluate("1e2x"))
     End Sub
 
     <Fact>
@@ -168,5 +173,23 @@ Public Class FormMainTests
         Assert.Equal("1?", Evaluate("atan2(1)"))
         Assert.Equal("3", Evaluate("round(2.5)"))
         Assert.Equal("7\0?", Evaluate("7\0"))
+    End Sub
+
+    <Fact>
+    Public Sub CallsNestInsideArguments()
+        Assert.Equal("0.79", Evaluate("round(atan2(1,1),2)"))
+        Assert.Equal("1.284", Evaluate("round(cot(1)*2,3)"))
+        Assert.Equal(Math.Sin(Math.Log(1.3 / 0.7) / 2), CDbl(Evaluate("sin(harctan(0.1+0.2))")), 0.000000000001)
+    End Sub
+
+    <Fact>
+    Public Sub ModCutShortByCEIsAnError()
+        Form.ButtonClear.PerformClick()
+        Form.Button7.PerformClick()
+        Form.ButtonMod.PerformClick()
+        Form.ButtonCE.PerformClick()
+        Form.ButtonEqual.PerformClick()
+        Assert.Equal("7mo?", Form.AnswerTextBox.Text)
+        AssertMarker("E", Color.Red)
     End Sub
 End Class
