@@ -154,8 +154,6 @@ Module CmmonModule
         ' False means the file is overwritten on every call.
         Dim outstr As System.IO.TextWriter = My.Computer.FileSystem.OpenTextFileWriter(ss, False, System.Text.Encoding.Default)
 
-        Dim tooc As String = CStr(Now())
-
         outstr.WriteLine(Str)
         outstr.Close()
     End Sub

@@ -46,8 +46,6 @@ Public Class FormMain
         If ErrorFlag = False Then
             'エラーなし
             Dim c As String
-            Dim First As Integer
-            Dim Last As Integer
             Dim s1 As String
             Dim Answer As Double
             Dim sAnswer As String
@@ -288,7 +286,6 @@ Public Class FormMain
     ''' function through EvalFunction. Empty brackets, as in "sin()", are an error.
     ''' </summary>
     Private Function CalcFunction(ByVal s0 As String) As String
-        Dim Stc As New Stack(Of StackForm)
         Dim s1 As String
         Dim s2 As String
         Dim s3 As String
@@ -320,8 +317,6 @@ Public Class FormMain
     ''' the first branch hands the text straight to ReversePolish.
     ''' </summary>
     Private Function CalcEquation(ByVal s0 As String) As String
-        Dim Stc As New Stack(Of StackForm)
-        Dim s1 As String
         Dim s2 As String
         Dim s3 As String
         Dim tfc As FunctionType
@@ -376,7 +371,6 @@ Public Class FormMain
         Dim Stc As New Stack(Of StackForm)
         Dim s1 As String
         Dim s2 As String
-        Dim s3 As String
         Dim dev As String
         Dim fc As FunctionType
 
@@ -471,11 +465,9 @@ Public Class FormMain
     Private Function CheckFunction(ByVal ss As String, Optional ByVal Pos As Integer = 0) As FunctionType
         Dim fc As FunctionType
         Dim Pos1 As Integer
-        Dim Pos2 As Integer
         Dim Name As String
         Dim i As Integer
         Dim FuncN As String()
-        Dim s1 As String
 
         fc.Name = ""
         fc.Args = ""
@@ -535,7 +527,6 @@ Public Class FormMain
     ''' </summary>
     Private Function GetFunctionName(ByVal Str As String, Optional ByVal Pos0 As Integer = 0) As String
         Dim s As String
-        Dim s1 As String
         Dim Name As String = ""
         Dim i As Integer
         Dim j As Integer
@@ -814,7 +805,6 @@ Public Class FormMain
         Dim OPND As New Stack(Of Double)
         Dim opndCNT As Integer = 0
         Dim opCnt As Integer = 0
-        Dim pd As String
         Dim pm As String
         Dim step1 As Double
         Dim step2 As Double
@@ -1281,7 +1271,6 @@ Public Class FormMain
         Dim MyV As Double
         Dim MyV1 As Double
         Dim MyV2 As Double
-        Dim arg As Double
         Dim d As Integer
         Dim myException As Exception
 
@@ -1650,10 +1639,8 @@ Public Class FormMain
             Handles LabelError.Click
         Dim s1 As String
         Dim p1 As Integer
-        Dim l As Integer
         Dim MyString As String
         Dim i As Integer
-        Dim c, j As Integer
 
         ' Help lookup on the raw entry text, which is not lowercased. The part before the first
         ' "(" must equal a name exactly, so "sin(" finds help but "2*sin(" and "SIN(" do not.
@@ -1661,7 +1648,6 @@ Public Class FormMain
         MyString = EntryTextBox.Text
 
         If MyString <> "" Then
-            l = MyString.Length()
             p1 = MyString.IndexOf("(")
             If p1 >= 0 Then
                 MyString = MyString.Substring(0, p1)
