@@ -251,30 +251,25 @@ Public Class FormMain
     ''' and then every X by str.
     ''' </summary>
     Private Function Pop(ByVal str As String, ByRef Stc As Stack(Of StackForm)) As String
-        Dim sb As String
         Dim sf As StackForm = Stc.Pop()
 
         If sf.fName = "" Then
             sf.Block = sf.Block.Replace("X", str)
-            sb = sf.Args
-            sb = sb.Replace(sb, sf.Block)
             ' Example: Eq "2-(0-3)", Args "(0-3)" and str "-3" give "2--3", which the next two
             ' lines turn into "2+3".
-            sf.Eq = sf.Eq.Replace(sf.Args, sb)
+            sf.Eq = sf.Eq.Replace(sf.Args, sf.Block)
             '--->"--"という部分の符号処理
             sf.Eq = sf.Eq.Replace("--", "+")
             sf.Eq = sf.Eq.Replace("+-", "-")
         Else
             sf.Block = sf.Block.Replace("X", str)
-            sb = sf.Args
-            sb = sb.Replace(sb, sf.Block)
             ' Example: Eq "2*cot(1)", fName "cot(1)", str "1". The call becomes the bracketed
             ' expansion of cot with 1 in place of X. The brackets keep the expansion's own
             ' precedence apart from the text around it.
             sf.Eq = sf.Eq.Replace(sf.fName, "(" & sf.Ext & ")")
             ' Every X in the text is replaced. Input is lowercased in ButtonEqual_Click, so only
             ' expansion placeholders carry an uppercase X.
-            sf.Eq = sf.Eq.Replace("X", sb)
+            sf.Eq = sf.Eq.Replace("X", sf.Block)
             '--->"--"という部分の符号処理
             sf.Eq = sf.Eq.Replace("--", "+")
             sf.Eq = sf.Eq.Replace("+-", "-")
@@ -1263,10 +1258,8 @@ Public Class FormMain
     ''' decides whether a second value is read.
     ''' </summary>
     Private Function EvalFunction(ByVal s0 As String, ByVal fName As String) As String
-        Dim ReturnVal As String
         Dim Fnc As String()
         Dim ArgsNo As Integer
-        Dim fn As String
         Dim i As Integer
         Dim MyV As Double
         Dim MyV1 As Double
@@ -1371,9 +1364,7 @@ Public Class FormMain
             Return ""
         End Try
 
-        fn = MyV.ToString()
-        ReturnVal = fn
-        Return ReturnVal
+        Return MyV.ToString()
     End Function
     ''' <summary>
     ''' Mode 0 returns Val unchanged, 1 rounds down, 2 rounds half up toward plus infinity, and 3
