@@ -1128,15 +1128,9 @@ Public Class FormMain
                         End While
                         Try
                             Dim x As Integer = CInt(v)
-                            If x > 0 Then
-                                step1 = 10 ^ x
-                                step2 = CDbl(v1) * step1
-                                v1 = step2.ToString()
-                            Else
-                                step1 = 10 ^ x
-                                step2 = CDbl(v1) * step1
-                                v1 = step2.ToString()
-                            End If
+                            step1 = 10 ^ x
+                            step2 = CDbl(v1) * step1
+                            v1 = step2.ToString()
                         Catch ex As Exception
                             ErrorFlag = True
                             ErrorMsg = s0 & "?"
