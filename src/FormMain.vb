@@ -593,7 +593,6 @@ Public Class FormMain
     ''' against "sinh" or "asin" gives False.
     ''' </summary>
     Private Function CheckFunctionName(ByVal Name1 As String, ByVal Name2 As String) As Boolean
-        Dim s As Char
         Dim Pos As Integer
 
         CheckFunctionName = False
@@ -605,8 +604,6 @@ Public Class FormMain
             Else
                 CheckFunctionName = False
             End If
-        ElseIf Pos > 0 Then
-            s = CChar(Name2.Substring(Pos - 1, 1))
         Else
             CheckFunctionName = False
         End If
