@@ -48,9 +48,9 @@ Module CmmonModule
                 If s = """" Then
                     flag = Not flag
                 ElseIf s <> " " And s <> "　" Then
-                    str += CStr(s)
+                    str += s
                 ElseIf flag = True Then
-                    str += CStr(s)
+                    str += s
                 End If
             Next
         Else
