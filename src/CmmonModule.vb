@@ -61,16 +61,16 @@ Module CmmonModule
     End Function
     '切捨て
     Public Function Trim(ByVal str As String, ByVal cn As Integer) As String
-        Dim s_left, constE As String
+        Dim s_exponent, s_mantissa As String
         Dim ex, len As Integer
 
         len = str.Length
 
         ex = str.IndexOf("E")
         If ex >= 0 And len > cn Then
-            s_left = str.Substring(ex)
-            constE = str.Substring(0, cn - s_left.Length + 1)
-            str = RoundTrim(constE, cn - s_left.Length) + s_left
+            s_exponent = str.Substring(ex)
+            s_mantissa = str.Substring(0, cn - s_exponent.Length + 1)
+            str = RoundTrim(s_mantissa, cn - s_exponent.Length) + s_exponent
         Else
             If len > cn Then
                 str = RoundTrim(str, cn)
