@@ -783,7 +783,6 @@ Public Class FormMain
     ''' then + and -. Returns the value as text, or "" with ErrorFlag set.
     ''' </summary>
     Private Function ReversePolish(ByVal s0 As String) As String
-        Dim s1 As String
         Dim v1 As String
         Dim v2 As Double
         Dim q As New Queue
@@ -1166,11 +1165,6 @@ Public Class FormMain
                 Exit Do
             End Try
         Loop
-
-        s1 = ""
-        For Each v In q
-            s1 = s1 & v & " : "
-        Next
 
         OPND.Clear()
         ' Queue.Dequeue throws when q is empty, which ends this loop. For each operator the right
